@@ -66,7 +66,7 @@ Public Class Form3
         Dim LocalFileName As String = "test.rar"
 
         '下载文件路径
-        Dim strUrlString As String = "http://203.0.113.10/1.rar"
+        Dim strUrlString As String = My.Settings.DownloadUrl
 
         Dim pos As Long = 0
 

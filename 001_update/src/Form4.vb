@@ -6,7 +6,7 @@ Public Class Form4
         Try
             ' Only the size of the remote file is needed here. The response is closed unread, and
             ' the size becomes Form3's progress target.
-            Dim Req As WebRequest = WebRequest.Create("http://203.0.113.10/1.rar")
+            Dim Req As WebRequest = WebRequest.Create(My.Settings.DownloadUrl)
             Dim Rep As WebResponse = Req.GetResponse '获取资源的大小
             Dim Temp As String = Rep.ContentLength.ToString
             Rep.Close()

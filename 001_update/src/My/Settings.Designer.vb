@@ -43,6 +43,15 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://203.0.113.10/1.rar")>  _
+        Public ReadOnly Property DownloadUrl() As String
+            Get
+                Return CType(Me("DownloadUrl"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
