@@ -1,14 +1,14 @@
 ''' <summary>Each program starts as its own Main starts it, and its main window shows its controls.</summary>
 Public Class StartTests
 
-    ''' <summary>Runs main until its window is up alone, checks the window, then closes it.</summary>
+    ''' <summary>Runs main until its main window is up alone, with no dialog, checks the window, then closes it.</summary>
     Private Sub Start(ByVal main As Action, ByVal check As Action(Of Form))
         Dim checkedForm As Form = Nothing
         Dim failure As Exception = Nothing
         Ui.Run(Sub()
                    AddHandler Application.Idle,
                        Sub()
-                           If checkedForm IsNot Nothing OrElse Application.OpenForms.Count <> 1 OrElse Not Application.OpenForms(0).Visible Then Return
+                           If checkedForm IsNot Nothing OrElse Application.OpenForms.Count <> 1 OrElse Not Application.OpenForms(0).Visible OrElse Application.OpenForms(0).Modal Then Return
                            checkedForm = Application.OpenForms(0)
                            Try
                                check(checkedForm)
@@ -37,8 +37,10 @@ Public Class StartTests
               End Sub)
     End Sub
 
+    ''' <summary>A colour file is there, so that Form2 shows no message while it loads.</summary>
     <Fact>
     Sub SelriviaStartsWithForm2()
+        SelriviaTests.WriteSkin(SelriviaTests.Skin(AddressOf SelriviaTests.Original))
         Start(Sub() selrivia.My.MyApplication.Main(New String() {}),
               Sub(shown)
                   Dim window = Assert.IsType(Of selrivia.Form2)(shown)

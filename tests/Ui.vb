@@ -4,7 +4,7 @@ Imports System.Threading
 ''' <summary>
 ''' Runs a test's steps on a thread of their own, as the program's UI thread. While they run, a
 ''' timer closes each message box that opens, keeping its text in Messages, and hands any other
-''' dialog to the test.
+''' dialog to the test. Forms left open are closed at the end.
 ''' </summary>
 Friend Module Ui
 
@@ -33,6 +33,9 @@ Friend Module Ui
                 Catch ex As Exception
                     failure = ex
                 End Try
+                For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    open.Close()
+                Next
                 timer.Dispose()
             End Sub)
         thread.SetApartmentState(ApartmentState.STA)
