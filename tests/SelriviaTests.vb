@@ -1,4 +1,5 @@
 Imports System.Drawing
+Imports System.Globalization
 Imports System.Reflection
 
 ''' <summary>Form2's three jobs, load, pick and save, on a colour file under the test HOME.</summary>
@@ -57,16 +58,24 @@ Public Class SelriviaTests
         Return Ui.Messages
     End Function
 
+    ''' <summary>Also where the regional list separator is a semicolon.</summary>
     <Fact>
     Sub LoadPaintsEachBoxAndTheTimerItsCaption()
         WriteSkin(Skin(AddressOf Original))
-        Dim messages = WithForm2(Sub(form)
-                                     For number = 1 To 16
-                                         Assert.Equal(Original(number).ToArgb(), Box(form, number).BackColor.ToArgb())
-                                         Assert.Equal(Original(number).ToArgb(), Caption(form, number).ForeColor.ToArgb())
-                                     Next
-                                 End Sub)
-        Assert.Empty(messages)
+        For Each culture In {CultureInfo.InvariantCulture, New CultureInfo("de-DE")}
+            CultureInfo.DefaultThreadCurrentCulture = culture
+            Try
+                Dim messages = WithForm2(Sub(form)
+                                             For number = 1 To 16
+                                                 Assert.Equal(Original(number).ToArgb(), Box(form, number).BackColor.ToArgb())
+                                                 Assert.Equal(Original(number).ToArgb(), Caption(form, number).ForeColor.ToArgb())
+                                             Next
+                                         End Sub)
+                Assert.Empty(messages)
+            Finally
+                CultureInfo.DefaultThreadCurrentCulture = Nothing
+            End Try
+        Next
     End Sub
 
     <Fact>
@@ -83,18 +92,26 @@ Public Class SelriviaTests
         Next
     End Sub
 
+    ''' <summary>A dialog cancelled after that leaves its box and caption as they were.</summary>
     <Fact>
     Sub PickGivesTheBoxTheDialogColourAndTheCaptionFollows()
         WriteSkin(Skin(AddressOf Original))
+        Dim answer = DialogResult.OK
         WithForm2(Sub(form)
-                      GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.TextBox4, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                      Dim click = GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance)
+                      click.Invoke(form.TextBox4, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
                       Assert.Equal(Picked(4).ToArgb(), form.TextBox4.BackColor.ToArgb())
                       Ui.Pump(300)
                       Assert.Equal(Picked(4).ToArgb(), form.Label5.ForeColor.ToArgb())
+                      answer = DialogResult.Cancel
+                      click.Invoke(form.TextBox1, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                      Ui.Pump(300)
+                      Assert.Equal(Original(1).ToArgb(), form.TextBox1.BackColor.ToArgb())
+                      Assert.Equal(Original(1).ToArgb(), form.Label1.ForeColor.ToArgb())
                   End Sub,
                   Sub(dialog)
-                      selrivia.My.MyProject.Forms.Form2.ColorDialog1.Color = Picked(4)
-                      dialog.DialogResult = DialogResult.OK
+                      If answer = DialogResult.OK Then selrivia.My.MyProject.Forms.Form2.ColorDialog1.Color = Picked(4)
+                      dialog.DialogResult = answer
                   End Sub)
     End Sub
 

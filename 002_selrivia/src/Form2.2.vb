@@ -319,27 +319,27 @@ Partial Public Class Form2
             Dim zuihou23 As String = hongsejieguozuihou101 & "," & luse1013 & "," & lanse1016
             Dim zuihou24 As String = hongsejieguozuihou52 & "," & luse55 & "," & lanse58
 
-            ' Text without "#" goes to the colour converter, which reads "231,40,35" as red,
-            ' green, blue. It splits on the current culture's list separator, and a value outside
+            ' The colour converter reads "231,40,35" as red, green, blue. It is asked to use the
+            ' invariant culture, whose list separator is the comma used above, and a value outside
             ' 0 to 255 or a non-number throws. All key lookups finish before this point, so a
             ' missing key leaves every box unchanged. A bad value here can leave the earlier boxes
             ' already coloured.
-            TextBox1.BackColor = System.Drawing.ColorTranslator.FromHtml(zuihou9)
-            TextBox2.BackColor = System.Drawing.ColorTranslator.FromHtml(zuihou10)
-            TextBox3.BackColor = System.Drawing.ColorTranslator.FromHtml(zuihou11)
-            TextBox4.BackColor = System.Drawing.ColorTranslator.FromHtml(zuihou12)
-            TextBox5.BackColor = System.Drawing.ColorTranslator.FromHtml(zuihou13)
-            TextBox6.BackColor = System.Drawing.ColorTranslator.FromHtml(zuihou14)
-            TextBox7.BackColor = System.Drawing.ColorTranslator.FromHtml(zuihou15)
-            TextBox8.BackColor = System.Drawing.ColorTranslator.FromHtml(zuihou16)
-            TextBox9.BackColor = System.Drawing.ColorTranslator.FromHtml(zuihou17)
-            TextBox10.BackColor = System.Drawing.ColorTranslator.FromHtml(zuihou18)
-            TextBox11.BackColor = System.Drawing.ColorTranslator.FromHtml(zuihou19)
-            TextBox12.BackColor = System.Drawing.ColorTranslator.FromHtml(zuihou20)
-            TextBox13.BackColor = System.Drawing.ColorTranslator.FromHtml(zuihou21)
-            TextBox14.BackColor = System.Drawing.ColorTranslator.FromHtml(zuihou22)
-            TextBox15.BackColor = System.Drawing.ColorTranslator.FromHtml(zuihou23)
-            TextBox16.BackColor = System.Drawing.ColorTranslator.FromHtml(zuihou24)
+            TextBox1.BackColor = New System.Drawing.ColorConverter().ConvertFromInvariantString(zuihou9)
+            TextBox2.BackColor = New System.Drawing.ColorConverter().ConvertFromInvariantString(zuihou10)
+            TextBox3.BackColor = New System.Drawing.ColorConverter().ConvertFromInvariantString(zuihou11)
+            TextBox4.BackColor = New System.Drawing.ColorConverter().ConvertFromInvariantString(zuihou12)
+            TextBox5.BackColor = New System.Drawing.ColorConverter().ConvertFromInvariantString(zuihou13)
+            TextBox6.BackColor = New System.Drawing.ColorConverter().ConvertFromInvariantString(zuihou14)
+            TextBox7.BackColor = New System.Drawing.ColorConverter().ConvertFromInvariantString(zuihou15)
+            TextBox8.BackColor = New System.Drawing.ColorConverter().ConvertFromInvariantString(zuihou16)
+            TextBox9.BackColor = New System.Drawing.ColorConverter().ConvertFromInvariantString(zuihou17)
+            TextBox10.BackColor = New System.Drawing.ColorConverter().ConvertFromInvariantString(zuihou18)
+            TextBox11.BackColor = New System.Drawing.ColorConverter().ConvertFromInvariantString(zuihou19)
+            TextBox12.BackColor = New System.Drawing.ColorConverter().ConvertFromInvariantString(zuihou20)
+            TextBox13.BackColor = New System.Drawing.ColorConverter().ConvertFromInvariantString(zuihou21)
+            TextBox14.BackColor = New System.Drawing.ColorConverter().ConvertFromInvariantString(zuihou22)
+            TextBox15.BackColor = New System.Drawing.ColorConverter().ConvertFromInvariantString(zuihou23)
+            TextBox16.BackColor = New System.Drawing.ColorConverter().ConvertFromInvariantString(zuihou24)
         Catch ex As Exception
             ' The same message covers a missing file, a missing key and a bad colour value, and
             ' the exception detail is not shown.
