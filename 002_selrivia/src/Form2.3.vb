@@ -48,85 +48,101 @@ Partial Public Class Form2
     ''' stored colour for its slot, and the timer reads it from there.
     ''' </summary>
     Private Sub TextBox1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox1.MouseClick
-        ' The result of ShowDialog is not checked. The box always gets whatever Color the dialog
-        ' holds once it closes.
-        Me.ColorDialog1.ShowDialog()
-        TextBox1.BackColor = ColorDialog1.Color
+        ' Only a colour chosen with OK is taken. A cancelled or closed dialog leaves the box as
+        ' it was.
+        If Me.ColorDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox1.BackColor = ColorDialog1.Color
+        End If
     End Sub
 
     Private Sub TextBox2_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox2.MouseClick
-        Me.ColorDialog1.ShowDialog()
-        TextBox2.BackColor = ColorDialog1.Color
+        If Me.ColorDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox2.BackColor = ColorDialog1.Color
+        End If
     End Sub
 
     Private Sub TextBox3_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox3.MouseClick
-        Me.ColorDialog1.ShowDialog()
-        TextBox3.BackColor = ColorDialog1.Color
+        If Me.ColorDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox3.BackColor = ColorDialog1.Color
+        End If
     End Sub
 
     Private Sub TextBox4_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox4.MouseClick
-        Me.ColorDialog1.ShowDialog()
-        TextBox4.BackColor = ColorDialog1.Color
+        If Me.ColorDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox4.BackColor = ColorDialog1.Color
+        End If
     End Sub
 
     Private Sub TextBox5_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox5.MouseClick
-        Me.ColorDialog1.ShowDialog()
-        TextBox5.BackColor = ColorDialog1.Color
+        If Me.ColorDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox5.BackColor = ColorDialog1.Color
+        End If
     End Sub
 
     Private Sub TextBox6_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox6.MouseClick
-        Me.ColorDialog1.ShowDialog()
-        TextBox6.BackColor = ColorDialog1.Color
+        If Me.ColorDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox6.BackColor = ColorDialog1.Color
+        End If
     End Sub
 
     Private Sub TextBox7_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox7.MouseClick
-        Me.ColorDialog1.ShowDialog()
-        TextBox7.BackColor = ColorDialog1.Color
+        If Me.ColorDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox7.BackColor = ColorDialog1.Color
+        End If
     End Sub
 
     Private Sub TextBox8_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox8.MouseClick
-        Me.ColorDialog1.ShowDialog()
-        TextBox8.BackColor = ColorDialog1.Color
+        If Me.ColorDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox8.BackColor = ColorDialog1.Color
+        End If
     End Sub
 
     Private Sub TextBox9_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox9.MouseClick
-        Me.ColorDialog1.ShowDialog()
-        TextBox9.BackColor = ColorDialog1.Color
+        If Me.ColorDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox9.BackColor = ColorDialog1.Color
+        End If
     End Sub
 
     Private Sub TextBox10_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox10.MouseClick
-        Me.ColorDialog1.ShowDialog()
-        TextBox10.BackColor = ColorDialog1.Color
+        If Me.ColorDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox10.BackColor = ColorDialog1.Color
+        End If
     End Sub
 
     Private Sub TextBox11_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox11.MouseClick
-        Me.ColorDialog1.ShowDialog()
-        TextBox11.BackColor = ColorDialog1.Color
+        If Me.ColorDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox11.BackColor = ColorDialog1.Color
+        End If
     End Sub
 
     Private Sub TextBox12_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox12.MouseClick
-        Me.ColorDialog1.ShowDialog()
-        TextBox12.BackColor = ColorDialog1.Color
+        If Me.ColorDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox12.BackColor = ColorDialog1.Color
+        End If
     End Sub
 
     Private Sub TextBox13_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox13.MouseClick
-        Me.ColorDialog1.ShowDialog()
-        TextBox13.BackColor = ColorDialog1.Color
+        If Me.ColorDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox13.BackColor = ColorDialog1.Color
+        End If
     End Sub
 
     Private Sub TextBox14_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox14.MouseClick
-        Me.ColorDialog1.ShowDialog()
-        TextBox14.BackColor = ColorDialog1.Color
+        If Me.ColorDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox14.BackColor = ColorDialog1.Color
+        End If
     End Sub
 
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        Me.ColorDialog1.ShowDialog()
-        TextBox15.BackColor = ColorDialog1.Color
+        If Me.ColorDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox15.BackColor = ColorDialog1.Color
+        End If
     End Sub
 
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        Me.ColorDialog1.ShowDialog()
-        TextBox16.BackColor = ColorDialog1.Color
+        If Me.ColorDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox16.BackColor = ColorDialog1.Color
+        End If
     End Sub
 
     ''' <summary>
