@@ -108,9 +108,9 @@ Partial Public Class Form2
             Dim lanse11111 As String = Split(fencidisi, "blue=")(1) '获取35 
             Dim lanse22222 As String = Split(lanse11111, "/")(0) '获取35
             Dim lanse33333 As String = Trim(lanse22222)
-            ' "special attribute" is also the start of "special attribute label", so whichever of
-            ' the two comes first in the file is the one read here.
-            Dim special As String = Split(tihuan4, "special attribute")(1) '获取special
+            ' "special attribute" is also the start of "special attribute label", so the match
+            ' skips a name followed by " label".
+            Dim special As String = System.Text.RegularExpressions.Regex.Split(tihuan4, "special attribute(?! label)", System.Text.RegularExpressions.RegexOptions.IgnoreCase)(1) '获取special
             Dim fencidiwu As String = Trim(Split(special, "/")(0)) '获取red=231 green=40 blue=35
 
 
@@ -125,9 +125,9 @@ Partial Public Class Form2
             Dim lanse111111 As String = Split(fencidiwu, "blue=")(1) '获取35 
             Dim lanse222222 As String = Split(lanse111111, "/")(0) '获取35
             Dim lanse333333 As String = Trim(lanse222222)
-            ' "attribute label" also matches inside "special attribute label", and whichever comes
-            ' first in the file is read.
-            Dim label As String = Split(tihuan4, "attribute label")(1) '获取label
+            ' "attribute label" also stands inside "special attribute label", so the match skips
+            ' a name that follows "special ".
+            Dim label As String = System.Text.RegularExpressions.Regex.Split(tihuan4, "(?<!special )attribute label", System.Text.RegularExpressions.RegexOptions.IgnoreCase)(1) '获取label
             Dim fencidi6 As String = Trim(Split(label, "/")(0)) '获取red=231 green=40 blue=35
 
 

@@ -197,10 +197,9 @@ Partial Public Class Form2
             'out for special attribute
             '--
             Dim fmbili1str_out3 As String()
-            ' The same first-occurrence rule applies here. "special attribute" is also the start
-            ' of "special attribute label", so the plain "special attribute" entry must come
-            ' before the label entry in the file for its own values to be read.
-            fmbili1str_out3 = Split(fmxy, "special attribute", , CompareMethod.Text)
+            ' "special attribute" is also the start of "special attribute label", so the match
+            ' skips a name followed by " label", wherever that entry stands in the file.
+            fmbili1str_out3 = System.Text.RegularExpressions.Regex.Split(fmxy, "special attribute(?! label)", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
             Dim fmbili2str_out3 As String()
             fmbili2str_out3 = Split(fmbili1str_out3(1), "/", , CompareMethod.Text)
 
@@ -236,12 +235,9 @@ Partial Public Class Form2
             'out for attribute label
             '---
             Dim fmbili1str_out4 As String()
-            ' Split takes the first occurrence of the name and ignores word boundaries, so
-            ' "attribute label" also matches inside "special attribute label". The values read
-            ' here come from whichever of the two entries appears first in the file. If they are
-            ' not the plain "attribute label" entry's own values, the search string built from
-            ' them finds nothing and that entry is left unchanged.
-            fmbili1str_out4 = Split(fmxy, "attribute label", , CompareMethod.Text)
+            ' "attribute label" also stands inside "special attribute label", so the match skips
+            ' a name that follows "special ", wherever that entry stands in the file.
+            fmbili1str_out4 = System.Text.RegularExpressions.Regex.Split(fmxy, "(?<!special )attribute label", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
             Dim fmbili2str_out4 As String()
             fmbili2str_out4 = Split(fmbili1str_out4(1), "/", , CompareMethod.Text)
 
