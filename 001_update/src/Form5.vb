@@ -78,6 +78,7 @@ Public Class Form5
         ' Example: a header followed by two entries splits into three parts, so the loop visits 1
         ' and 2.
         For xitems = 1 To UBound(file2, 1)
+            Err.Clear()
             file3 = CStr(xitems)
             My.Application.DoEvents()
 
@@ -114,8 +115,9 @@ Public Class Form5
             file26 = Replace(file25, ":", "", 1, -1, CompareMethod.Binary)
             file27 = Replace(file26, " ", "", 1, -1, CompareMethod.Binary)
 
-            ' Empty list text adds no rows.
-            If bpupcontectdes_list <> Nothing Then
+            ' Empty list text adds no rows, and neither does an entry that failed to split above,
+            ' whose values would be the previous entry's.
+            If bpupcontectdes_list <> Nothing And Err.Number = 0 Then
 
                 File27_2 = "\Sports Interactive\Football Manager 2011"
 
