@@ -88,6 +88,7 @@ Public Class Form3
             localStream = New FileStream(LocalFileName, FileMode.Create)
             pos = 0
         End If
+        Dim responseStream As Stream = Nothing
         Try
             '生成web访问请求   
             Dim myHttpWebRequest As HttpWebRequest = DirectCast(WebRequest.Create(strUrlString), HttpWebRequest)
@@ -98,7 +99,7 @@ Public Class Form3
                 myHttpWebRequest.AddRange(CType(pos, Integer))
             End If
             '生成响应流   
-            Dim responseStream As Stream = myHttpWebRequest.GetResponse.GetResponseStream
+            responseStream = myHttpWebRequest.GetResponse.GetResponseStream
             ' The array has 513 elements because 512 is its upper bound, but each read uses 512.
             Dim buffer(512) As Byte
             Dim sumBytes As Integer = 0
@@ -115,8 +116,10 @@ Public Class Form3
             responseStream.Close()
             My.Application.DoEvents()
         Catch ex As Exception
-            ' The partial file is kept, so the next run resumes from its length.
+            ' The partial file is kept, so the next run resumes from its length. Closing the
+            ' response stream also releases the response and its connection.
             localStream.Close()
+            If responseStream IsNot Nothing Then responseStream.Close()
             My.Computer.FileSystem.WriteAllText("Test.txt", "错误报告3：" & ex.Message & vbNewLine, True)
         End Try
 
