@@ -11,26 +11,25 @@ Public Class Form3
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Try
-            Dim fd As Long
+            Dim fileSize As Long
             Dim FileName As Object
-            Dim ff As Object = Label1.Text
+            Dim totalSize As Object = Label1.Text
             FileName = "test.rar" ' name of file 
             My.Application.DoEvents()
             ' The path is relative, so it resolves against the current directory, which is where
             ' Start writes the same file.
-            fd = My.Computer.FileSystem.GetFileInfo(FileName).Length ' get the FileSystemInfo for my target file.
+            fileSize = My.Computer.FileSystem.GetFileInfo(FileName).Length ' get the FileSystemInfo for my target file.
             My.Application.DoEvents()
             ProgressBar1.Visible = True
             My.Application.DoEvents()
             ProgressBar1.Minimum = 0
-            ProgressBar1.Maximum = ff
+            ProgressBar1.Maximum = totalSize
             My.Application.DoEvents()
-            b = fd
             My.Application.DoEvents()
             ' Value must stay within 0 to Maximum, so a file longer than the reported size throws
             ' here and goes to the catch below.
-            ProgressBar1.Value = b
-            If b >= ff Then
+            ProgressBar1.Value = fileSize
+            If fileSize >= totalSize Then
                 My.Application.DoEvents()
                 My.Application.DoEvents()
                 Timer1.Stop()
@@ -50,15 +49,13 @@ Public Class Form3
     ''' <summary>
     ''' The timer starts before the thread, but its first tick comes only after 500 ms.
     ''' </summary>
-    Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Form3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Timer1.Start()
         Dim downloadThread As Thread
         downloadThread = New Thread(AddressOf Me.Start)
         downloadThread.Start()
     End Sub
 
-
-    Dim b As Integer
 
     Private Sub Start()
 

@@ -8,9 +8,9 @@ Public Class Form4
             ' the size becomes Form3's progress target.
             Dim Req As WebRequest = WebRequest.Create(My.Settings.DownloadUrl)
             Dim Rep As WebResponse = Req.GetResponse '获取资源的大小
-            Dim Temp As String = Rep.ContentLength.ToString
+            Dim RemoteSize As String = Rep.ContentLength.ToString
             Rep.Close()
-            Form3.Label1.Text = Temp
+            Form3.Label1.Text = RemoteSize
             Me.Close()
         Catch ex As Exception
             My.Computer.FileSystem.WriteAllText("Test.txt", "错误报告2：" & ex.Message & vbNewLine, True)
