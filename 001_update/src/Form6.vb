@@ -2,8 +2,7 @@ Public Class Form6
     
     
     Private Sub Form6_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim get_content = bpup.TextBox1.Text
-        Dim content = get_content
+        Dim content = bpup.TextBox1.Text
         ' From here on, any failing step, such as a missing key or an out-of-range index, is
         ' skipped and its variable keeps its default. The form still fills the labels and closes.
         On Error Resume Next
@@ -22,52 +21,51 @@ Public Class Form6
 
             '-------------------------------处理连接-------------------------------------
 
-            Dim content_no_file = Split(content_rep, "file id=", , CompareMethod.Text)
             '---------------校验一坨-----------------
-            Dim content_forceoverwrite = Split(content_no_file(js), "forceoverwrite=", , CompareMethod.Text)
+            Dim content_forceoverwrite = Split(content_splitfile(js), "forceoverwrite=", , CompareMethod.Text)
             ' The keys must appear in this order within the entry. Each split continues from the
             ' text after the previous key.
-            Dim foverwrite = Trim(content_forceoverwrite(0))
+            Dim id = Trim(content_forceoverwrite(0))
 
             Dim content_filename = Split(content_forceoverwrite(1), "filename=", , CompareMethod.Text)
-            Dim filename = Trim(content_filename(0))
+            Dim foverwrite = Trim(content_filename(0))
 
             Dim content_size = Split(content_filename(1), "size=", , CompareMethod.Text)
-            Dim fsize = Trim(content_size(0))
+            Dim filename = Trim(content_size(0))
 
             Dim content_url = Split(content_size(1), "url=", , CompareMethod.Text)
-            Dim filesrc = Trim(content_url(0))
+            Dim fsize = Trim(content_url(0))
 
             Dim content_targetdir = Split(content_url(1), "targetdir=", , CompareMethod.Text)
-            Dim targetdir = Trim(content_targetdir(0))
+            Dim filesrc = Trim(content_targetdir(0))
 
             Dim content_dbpath = Split(content_targetdir(1), "dbpath=", , CompareMethod.Text)
-            Dim dbpath = Trim(content_dbpath(0))
+            Dim targetdir = Trim(content_dbpath(0))
 
             Dim content_rarname = Split(content_dbpath(1), "rarname=", , CompareMethod.Text)
-            Dim rarname = Trim(content_rarname(0))
+            Dim dbpath = Trim(content_rarname(0))
 
             Dim content_url1 = Split(content_rarname(1), "url1=", , CompareMethod.Text)
-            Dim url1 = Trim(content_url1(0))
+            Dim rarname = Trim(content_url1(0))
 
             Dim content_url2 = Split(content_url1(1), "url2=", , CompareMethod.Text)
-            Dim url2 = Trim(content_url2(0))
+            Dim url1 = Trim(content_url2(0))
 
             Dim content_gtime = Split(content_url2(1), "gtime=", , CompareMethod.Text)
-            Dim gtime = Trim(content_url2(0))
+            Dim url2 = Trim(content_gtime(0))
 
-            Dim del1 = Split(content_gtime(1), "/>", , CompareMethod.Text)
-            Dim del2 = Trim(del1(0))
+            Dim content_end = Split(content_gtime(1), "/>", , CompareMethod.Text)
+            Dim gtime = Trim(content_end(0))
 
             '------------------------------------Ping主机1-------------------------------------
-            Dim ip11
-            Dim install_rar_file1
+            Dim file1_tag
+            Dim file1_end
             On Error Resume Next
             ' This splits the original text, not content_rep, because the url patterns below
             ' include the quote marks that content_rep has removed.
-            Dim ip11_1 = Split(content, "<file id=""1""", , CompareMethod.Text)
-            install_rar_file1 = Split(ip11_1(1), "/>", , CompareMethod.Text)
-            ip11 = install_rar_file1(0)
+            Dim content_file1 = Split(content, "<file id=""1""", , CompareMethod.Text)
+            file1_end = Split(content_file1(1), "/>", , CompareMethod.Text)
+            file1_tag = file1_end(0)
 
             '------------------------------------更新文件列表处理完毕----------------------------------
 
@@ -79,20 +77,20 @@ Public Class Form6
             '提取IP地址
             '<file id="1" url="http://..." url1="http://..." url2="http://..." gtime="300"/>
             On Error Resume Next
-            Dim ip0_1 = Split(ip11, "url=""http://", , CompareMethod.Text)
-            Dim ip1_1 = Split(ip0_1(1), "/", , CompareMethod.Text)
-            ip0 = ip1_1(0)
+            Dim ip0_url = Split(file1_tag, "url=""http://", , CompareMethod.Text)
+            Dim ip0_parts = Split(ip0_url(1), "/", , CompareMethod.Text)
+            ip0 = ip0_parts(0)
 
             On Error Resume Next
-            Dim ip1_1_1 = Split(ip11, "url1=""http://", , CompareMethod.Text)
-            Dim iparr = Split(ip1_1_1(1), "/", , CompareMethod.Text)
-            ip1 = iparr(0)
+            Dim ip1_url = Split(file1_tag, "url1=""http://", , CompareMethod.Text)
+            Dim ip1_parts = Split(ip1_url(1), "/", , CompareMethod.Text)
+            ip1 = ip1_parts(0)
 
 
             On Error Resume Next
-            Dim ip2_1_1 = Split(ip11, "url2=""http://", , CompareMethod.Text)
-            Dim iparr2 = Split(ip2_1_1(1), "/", , CompareMethod.Text)
-            ip2 = iparr2(0)
+            Dim ip2_url = Split(file1_tag, "url2=""http://", , CompareMethod.Text)
+            Dim ip2_parts = Split(ip2_url(1), "/", , CompareMethod.Text)
+            ip2 = ip2_parts(0)
             '------------------------------------------------
             Dim myProcess As New Process()
             myProcess.StartInfo.RedirectStandardOutput = True
@@ -214,7 +212,7 @@ Public Class Form6
             ' An Integer equal to Nothing is 0, so both a failed read and a 0 ms reply get 51, 52
             ' or 53. These fallbacks differ from each other and rank after replies under 51 ms.
             If ms_value0 = Nothing Then
-                value_file_url1 = "51"
+                value_file_url1 = 51
             Else value_file_url1 = ms_value0
             End If
 
@@ -222,7 +220,7 @@ Public Class Form6
 
             Dim value_file_url2 As Integer
             If ms_value10 = Nothing Then
-                value_file_url2 = "52"
+                value_file_url2 = 52
             Else value_file_url2 = ms_value10
             End If
 
@@ -230,21 +228,21 @@ Public Class Form6
 
             Dim value_file_url3 As Integer
             If ms_value20 = Nothing Then
-                value_file_url3 = "53"
+                value_file_url3 = 53
             Else value_file_url3 = ms_value20
             End If
 
             Application.DoEvents()
             '调度分配值
             If (value_file_url1 = value_file_url2) Then
-                value_file_url1 = ms_value0 + "1"
-                value_file_url2 = ms_value10 + "2"
+                value_file_url1 = ms_value0 + 1
+                value_file_url2 = ms_value10 + 2
             ElseIf (value_file_url2 = value_file_url3) Then
-                value_file_url2 = ms_value10 + "2"
-                value_file_url3 = ms_value20 + "3"
+                value_file_url2 = ms_value10 + 2
+                value_file_url3 = ms_value20 + 3
             ElseIf (value_file_url1 = value_file_url3) Then
-                value_file_url1 = ms_value0 + "1"
-                value_file_url3 = ms_value20 + "3"
+                value_file_url1 = ms_value0 + 1
+                value_file_url3 = ms_value20 + 3
             End If
 
             Application.DoEvents()
