@@ -13,17 +13,16 @@ Partial Public Class Form2
 
             Dim fmcolorsfile As Object
             Dim fmcolortext As String
-            Dim StockDir As String
+            Dim DocumentsDir As String
 
-            StockDir = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
+            DocumentsDir = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
             ' The path is under the user's Documents folder and is not checked for existence. A
             ' missing file throws in ReadAllText and ends in the catch.
-            fmcolorsfile = StockDir + "\Sports Interactive\Football Manager 2008\settings\" + "fm colours.xml"
-            Dim fmcolorsfilexy = fmcolorsfile
+            fmcolorsfile = DocumentsDir + "\Sports Interactive\Football Manager 2008\settings\" + "fm colours.xml"
 
             ' The file is read and written with the same Encoding.Default, the system ANSI code
             ' page.
-            fmcolortext = My.Computer.FileSystem.ReadAllText(fmcolorsfilexy, System.Text.Encoding.Default)
+            fmcolortext = My.Computer.FileSystem.ReadAllText(fmcolorsfile, System.Text.Encoding.Default)
 
             Dim fm As String
             Dim fm1 As String
@@ -36,26 +35,26 @@ Partial Public Class Form2
             fm2 = Replace(fm1, ">", "")
 
 
-            Dim fmxy As String
+            Dim fmplain As String
 
 
             ' Removes CRLF pairs so that a value at the end of a line carries no line break,
             ' because VB Trim removes only spaces. A lone LF is not removed.
-            fmxy = Replace(fm2, ControlChars.NewLine, "")
+            fmplain = Replace(fm2, ControlChars.NewLine, "")
             '定标记
 
-            Dim fmbili1str As String()
+            Dim fmname1str As String()
             ' CompareMethod.Text makes the name match case-insensitive. Element 1 is the text
             ' between the first occurrence and the next one. If the name is absent, element 1 does
             ' not exist and the index throws.
-            fmbili1str = Split(fmxy, "low attribute", , CompareMethod.Text)
-            Dim fmbili2str As String()
+            fmname1str = Split(fmplain, "low attribute", , CompareMethod.Text)
+            Dim fmname2str As String()
             ' Removing the angle brackets turned the entry's self-closing "/>" into a lone "/", so
             ' element 0 holds only this entry's attributes and not the rest of the file.
-            fmbili2str = Split(fmbili1str(1), "/", , CompareMethod.Text)
+            fmname2str = Split(fmname1str(1), "/", , CompareMethod.Text)
 
             Dim fmstr As String
-            fmstr = Trim(fmbili2str(0))
+            fmstr = Trim(fmname2str(0))
             '定标记
 
             Dim fmr1str As String()
@@ -90,13 +89,13 @@ Partial Public Class Form2
             '----------------------------------------------
             'out for normal attribute
 
-            Dim fmbili1str_out As String()
-            fmbili1str_out = Split(fmxy, "normal attribute", , CompareMethod.Text)
-            Dim fmbili2str_out As String()
-            fmbili2str_out = Split(fmbili1str_out(1), "/", , CompareMethod.Text)
+            Dim fmname1str_out As String()
+            fmname1str_out = Split(fmplain, "normal attribute", , CompareMethod.Text)
+            Dim fmname2str_out As String()
+            fmname2str_out = Split(fmname1str_out(1), "/", , CompareMethod.Text)
 
             Dim fmstr_out As String
-            fmstr_out = Trim(fmbili2str_out(0))
+            fmstr_out = Trim(fmname2str_out(0))
             '定标记
 
             Dim fmr1str_out As String()
@@ -125,13 +124,13 @@ Partial Public Class Form2
             '--------------------------------------
             'out for good attribute
 
-            Dim fmbili1str_out1 As String()
-            fmbili1str_out1 = Split(fmxy, "good attribute", , CompareMethod.Text)
-            Dim fmbili2str_out1 As String()
-            fmbili2str_out1 = Split(fmbili1str_out1(1), "/", , CompareMethod.Text)
+            Dim fmname1str_out1 As String()
+            fmname1str_out1 = Split(fmplain, "good attribute", , CompareMethod.Text)
+            Dim fmname2str_out1 As String()
+            fmname2str_out1 = Split(fmname1str_out1(1), "/", , CompareMethod.Text)
 
             Dim fmstr_out1 As String
-            fmstr_out1 = Trim(fmbili2str_out1(0))
+            fmstr_out1 = Trim(fmname2str_out1(0))
             '定标记
 
             Dim fmr1str_out1 As String()
@@ -160,13 +159,13 @@ Partial Public Class Form2
             '--------------------------------------
             'out for excellent attribute
             '---
-            Dim fmbili1str_out2 As String()
-            fmbili1str_out2 = Split(fmxy, "excellent attribute", , CompareMethod.Text)
-            Dim fmbili2str_out2 As String()
-            fmbili2str_out2 = Split(fmbili1str_out2(1), "/", , CompareMethod.Text)
+            Dim fmname1str_out2 As String()
+            fmname1str_out2 = Split(fmplain, "excellent attribute", , CompareMethod.Text)
+            Dim fmname2str_out2 As String()
+            fmname2str_out2 = Split(fmname1str_out2(1), "/", , CompareMethod.Text)
 
             Dim fmstr_out2 As String
-            fmstr_out2 = Trim(fmbili2str_out2(0))
+            fmstr_out2 = Trim(fmname2str_out2(0))
             '定标记
 
             Dim fmr1str_out2 As String()
@@ -196,15 +195,15 @@ Partial Public Class Form2
 
             'out for special attribute
             '--
-            Dim fmbili1str_out3 As String()
+            Dim fmname1str_out3 As String()
             ' "special attribute" is also the start of "special attribute label", so the match
             ' skips a name followed by " label", wherever that entry stands in the file.
-            fmbili1str_out3 = System.Text.RegularExpressions.Regex.Split(fmxy, "special attribute(?! label)", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
-            Dim fmbili2str_out3 As String()
-            fmbili2str_out3 = Split(fmbili1str_out3(1), "/", , CompareMethod.Text)
+            fmname1str_out3 = System.Text.RegularExpressions.Regex.Split(fmplain, "special attribute(?! label)", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+            Dim fmname2str_out3 As String()
+            fmname2str_out3 = Split(fmname1str_out3(1), "/", , CompareMethod.Text)
 
             Dim fmstr_out3 As String
-            fmstr_out3 = Trim(fmbili2str_out3(0))
+            fmstr_out3 = Trim(fmname2str_out3(0))
             '定标记
 
             Dim fmr1str_out3 As String()
@@ -234,15 +233,15 @@ Partial Public Class Form2
 
             'out for attribute label
             '---
-            Dim fmbili1str_out4 As String()
+            Dim fmname1str_out4 As String()
             ' "attribute label" also stands inside "special attribute label", so the match skips
             ' a name that follows "special ", wherever that entry stands in the file.
-            fmbili1str_out4 = System.Text.RegularExpressions.Regex.Split(fmxy, "(?<!special )attribute label", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
-            Dim fmbili2str_out4 As String()
-            fmbili2str_out4 = Split(fmbili1str_out4(1), "/", , CompareMethod.Text)
+            fmname1str_out4 = System.Text.RegularExpressions.Regex.Split(fmplain, "(?<!special )attribute label", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+            Dim fmname2str_out4 As String()
+            fmname2str_out4 = Split(fmname1str_out4(1), "/", , CompareMethod.Text)
 
             Dim fmstr_out4 As String
-            fmstr_out4 = Trim(fmbili2str_out4(0))
+            fmstr_out4 = Trim(fmname2str_out4(0))
             '定标记
 
             Dim fmr1str_out4 As String()
@@ -271,13 +270,13 @@ Partial Public Class Form2
             '---
             'out for special attribute label
             '---
-            Dim fmbili1str_out5 As String()
-            fmbili1str_out5 = Split(fmxy, "special attribute label", , CompareMethod.Text)
-            Dim fmbili2str_out5 As String()
-            fmbili2str_out5 = Split(fmbili1str_out5(1), "/", , CompareMethod.Text)
+            Dim fmname1str_out5 As String()
+            fmname1str_out5 = Split(fmplain, "special attribute label", , CompareMethod.Text)
+            Dim fmname2str_out5 As String()
+            fmname2str_out5 = Split(fmname1str_out5(1), "/", , CompareMethod.Text)
 
             Dim fmstr_out5 As String
-            fmstr_out5 = Trim(fmbili2str_out5(0))
+            fmstr_out5 = Trim(fmname2str_out5(0))
             '定标记
 
             Dim fmr1str_out5 As String()
@@ -306,13 +305,13 @@ Partial Public Class Form2
             '---
             'out for profile extra text
             '---
-            Dim fmbili1str_out6 As String()
-            fmbili1str_out6 = Split(fmxy, "profile extra text", , CompareMethod.Text)
-            Dim fmbili2str_out6 As String()
-            fmbili2str_out6 = Split(fmbili1str_out6(1), "/", , CompareMethod.Text)
+            Dim fmname1str_out6 As String()
+            fmname1str_out6 = Split(fmplain, "profile extra text", , CompareMethod.Text)
+            Dim fmname2str_out6 As String()
+            fmname2str_out6 = Split(fmname1str_out6(1), "/", , CompareMethod.Text)
 
             Dim fmstr_out6 As String
-            fmstr_out6 = Trim(fmbili2str_out6(0))
+            fmstr_out6 = Trim(fmname2str_out6(0))
             '定标记
 
             Dim fmr1str_out6 As String()
@@ -341,13 +340,13 @@ Partial Public Class Form2
             '---
             'out for virtual player
             '---
-            Dim fmbili1str_out7 As String()
-            fmbili1str_out7 = Split(fmxy, "virtual player", , CompareMethod.Text)
-            Dim fmbili2str_out7 As String()
-            fmbili2str_out7 = Split(fmbili1str_out7(1), "/", , CompareMethod.Text)
+            Dim fmname1str_out7 As String()
+            fmname1str_out7 = Split(fmplain, "virtual player", , CompareMethod.Text)
+            Dim fmname2str_out7 As String()
+            fmname2str_out7 = Split(fmname1str_out7(1), "/", , CompareMethod.Text)
 
             Dim fmstr_out7 As String
-            fmstr_out7 = Trim(fmbili2str_out7(0))
+            fmstr_out7 = Trim(fmname2str_out7(0))
             '定标记
 
             Dim fmr1str_out7 As String()
@@ -389,13 +388,13 @@ Partial Public Class Form2
             '---
             'out for loan out
             '---
-            Dim fmbili1str_out8 As String()
-            fmbili1str_out8 = Split(fmxy, "loan out", , CompareMethod.Text)
-            Dim fmbili2str_out8 As String()
-            fmbili2str_out8 = Split(fmbili1str_out8(1), "/", , CompareMethod.Text)
+            Dim fmname1str_out8 As String()
+            fmname1str_out8 = Split(fmplain, "loan out", , CompareMethod.Text)
+            Dim fmname2str_out8 As String()
+            fmname2str_out8 = Split(fmname1str_out8(1), "/", , CompareMethod.Text)
 
             Dim fmstr_out8 As String
-            fmstr_out8 = Trim(fmbili2str_out8(0))
+            fmstr_out8 = Trim(fmname2str_out8(0))
             '定标记
 
             Dim fmr1str_out8 As String()
@@ -432,13 +431,13 @@ Partial Public Class Form2
             '---
             'out for loan in
             '---
-            Dim fmbili1str_out9 As String()
-            fmbili1str_out9 = Split(fmxy, "loan in", , CompareMethod.Text)
-            Dim fmbili2str_out9 As String()
-            fmbili2str_out9 = Split(fmbili1str_out9(1), "/", , CompareMethod.Text)
+            Dim fmname1str_out9 As String()
+            fmname1str_out9 = Split(fmplain, "loan in", , CompareMethod.Text)
+            Dim fmname2str_out9 As String()
+            fmname2str_out9 = Split(fmname1str_out9(1), "/", , CompareMethod.Text)
 
             Dim fmstr_out9 As String
-            fmstr_out9 = Trim(fmbili2str_out9(0))
+            fmstr_out9 = Trim(fmname2str_out9(0))
             '定标记
 
             Dim fmr1str_out9 As String()
@@ -468,13 +467,13 @@ Partial Public Class Form2
             '---
             'out for co own in
             '---
-            Dim fmbili1str_out10 As String()
-            fmbili1str_out10 = Split(fmxy, "co own in", , CompareMethod.Text)
-            Dim fmbili2str_out10 As String()
-            fmbili2str_out10 = Split(fmbili1str_out10(1), "/", , CompareMethod.Text)
+            Dim fmname1str_out10 As String()
+            fmname1str_out10 = Split(fmplain, "co own in", , CompareMethod.Text)
+            Dim fmname2str_out10 As String()
+            fmname2str_out10 = Split(fmname1str_out10(1), "/", , CompareMethod.Text)
 
             Dim fmstr_out10 As String
-            fmstr_out10 = Trim(fmbili2str_out10(0))
+            fmstr_out10 = Trim(fmname2str_out10(0))
             '定标记
 
             Dim fmr1str_out10 As String()
@@ -504,13 +503,13 @@ Partial Public Class Form2
             '------------------------
             'out for co own out
             '---
-            Dim fmbili1str_out11 As String()
-            fmbili1str_out11 = Split(fmxy, "co own out", , CompareMethod.Text)
-            Dim fmbili2str_out11 As String()
-            fmbili2str_out11 = Split(fmbili1str_out11(1), "/", , CompareMethod.Text)
+            Dim fmname1str_out11 As String()
+            fmname1str_out11 = Split(fmplain, "co own out", , CompareMethod.Text)
+            Dim fmname2str_out11 As String()
+            fmname2str_out11 = Split(fmname1str_out11(1), "/", , CompareMethod.Text)
 
             Dim fmstr_out11 As String
-            fmstr_out11 = Trim(fmbili2str_out11(0))
+            fmstr_out11 = Trim(fmname2str_out11(0))
             '定标记
 
             Dim fmr1str_out11 As String()
@@ -546,13 +545,13 @@ Partial Public Class Form2
             '---
             'out for trial in
             '---
-            Dim fmbili1str_out12 As String()
-            fmbili1str_out12 = Split(fmxy, "trial in", , CompareMethod.Text)
-            Dim fmbili2str_out12 As String()
-            fmbili2str_out12 = Split(fmbili1str_out12(1), "/", , CompareMethod.Text)
+            Dim fmname1str_out12 As String()
+            fmname1str_out12 = Split(fmplain, "trial in", , CompareMethod.Text)
+            Dim fmname2str_out12 As String()
+            fmname2str_out12 = Split(fmname1str_out12(1), "/", , CompareMethod.Text)
 
             Dim fmstr_out12 As String
-            fmstr_out12 = Trim(fmbili2str_out12(0))
+            fmstr_out12 = Trim(fmname2str_out12(0))
             '定标记
 
             Dim fmr1str_out12 As String()
@@ -582,13 +581,13 @@ Partial Public Class Form2
             '---
             'out for trial out
             '---
-            Dim fmbili1str_out13 As String()
-            fmbili1str_out13 = Split(fmxy, "trial out", , CompareMethod.Text)
-            Dim fmbili2str_out13 As String()
-            fmbili2str_out13 = Split(fmbili1str_out13(1), "/", , CompareMethod.Text)
+            Dim fmname1str_out13 As String()
+            fmname1str_out13 = Split(fmplain, "trial out", , CompareMethod.Text)
+            Dim fmname2str_out13 As String()
+            fmname2str_out13 = Split(fmname1str_out13(1), "/", , CompareMethod.Text)
 
             Dim fmstr_out13 As String
-            fmstr_out13 = Trim(fmbili2str_out13(0))
+            fmstr_out13 = Trim(fmname2str_out13(0))
             '定标记
 
             Dim fmr1str_out13 As String()
@@ -624,13 +623,13 @@ Partial Public Class Form2
             '---
             'out for shortlisted
             '---
-            Dim fmbili1str_out14 As String()
-            fmbili1str_out14 = Split(fmxy, "shortlisted", , CompareMethod.Text)
-            Dim fmbili2str_out14 As String()
-            fmbili2str_out14 = Split(fmbili1str_out14(1), "/", , CompareMethod.Text)
+            Dim fmname1str_out14 As String()
+            fmname1str_out14 = Split(fmplain, "shortlisted", , CompareMethod.Text)
+            Dim fmname2str_out14 As String()
+            fmname2str_out14 = Split(fmname1str_out14(1), "/", , CompareMethod.Text)
 
             Dim fmstr_out14 As String
-            fmstr_out14 = Trim(fmbili2str_out14(0))
+            fmstr_out14 = Trim(fmname2str_out14(0))
             '定标记
 
             Dim fmr1str_out14 As String()
@@ -657,7 +656,7 @@ Partial Public Class Form2
             Dim fmb_out14 As String
             fmb_out14 = Trim(fmb2str_out14(0))
             '-------------
-            Dim bili As Integer
+            Dim r As Integer
             Dim g As Integer
             Dim b As Integer
 
@@ -668,16 +667,16 @@ Partial Public Class Form2
             ' loan out, TextBox11 loan in, TextBox12 co own in, TextBox13 co own out, TextBox14
             ' trial in, TextBox15 trial out, TextBox16 shortlisted. The swatch alpha is never
             ' written.
-            bili = TextBox4.BackColor.R
+            r = TextBox4.BackColor.R
             g = TextBox4.BackColor.G
             b = TextBox4.BackColor.B
 
 
-            Dim bili_out As Integer
+            Dim r_out As Integer
             Dim g_out As Integer
             Dim b_out As Integer
 
-            bili_out = TextBox1.BackColor.R
+            r_out = TextBox1.BackColor.R
             g_out = TextBox1.BackColor.G
             b_out = TextBox1.BackColor.B
 
@@ -685,117 +684,117 @@ Partial Public Class Form2
             'for 2008
 
 
-            Dim bili_out1 As Integer
+            Dim r_out1 As Integer
             Dim g_out1 As Integer
             Dim b_out1 As Integer
 
-            bili_out1 = TextBox2.BackColor.R
+            r_out1 = TextBox2.BackColor.R
             g_out1 = TextBox2.BackColor.G
             b_out1 = TextBox2.BackColor.B
 
             '---
-            Dim bili_out2 As Integer
+            Dim r_out2 As Integer
             Dim g_out2 As Integer
             Dim b_out2 As Integer
 
-            bili_out2 = TextBox3.BackColor.R
+            r_out2 = TextBox3.BackColor.R
             g_out2 = TextBox3.BackColor.G
             b_out2 = TextBox3.BackColor.B
             '---
-            Dim bili_out3 As Integer
+            Dim r_out3 As Integer
             Dim g_out3 As Integer
             Dim b_out3 As Integer
 
-            bili_out3 = TextBox5.BackColor.R
+            r_out3 = TextBox5.BackColor.R
             g_out3 = TextBox5.BackColor.G
             b_out3 = TextBox5.BackColor.B
             '---
-            Dim bili_out4 As Integer
+            Dim r_out4 As Integer
             Dim g_out4 As Integer
             Dim b_out4 As Integer
 
-            bili_out4 = TextBox6.BackColor.R
+            r_out4 = TextBox6.BackColor.R
             g_out4 = TextBox6.BackColor.G
             b_out4 = TextBox6.BackColor.B
             '---
-            Dim bili_out5 As Integer
+            Dim r_out5 As Integer
             Dim g_out5 As Integer
             Dim b_out5 As Integer
 
-            bili_out5 = TextBox7.BackColor.R
+            r_out5 = TextBox7.BackColor.R
             g_out5 = TextBox7.BackColor.G
             b_out5 = TextBox7.BackColor.B
 
-            Dim bili_out6 As Integer
+            Dim r_out6 As Integer
             Dim g_out6 As Integer
             Dim b_out6 As Integer
 
-            bili_out6 = TextBox8.BackColor.R
+            r_out6 = TextBox8.BackColor.R
             g_out6 = TextBox8.BackColor.G
             b_out6 = TextBox8.BackColor.B
             '---
-            Dim bili_out7 As Integer
+            Dim r_out7 As Integer
             Dim g_out7 As Integer
             Dim b_out7 As Integer
 
-            bili_out7 = TextBox9.BackColor.R
+            r_out7 = TextBox9.BackColor.R
             g_out7 = TextBox9.BackColor.G
             b_out7 = TextBox9.BackColor.B
             '------------- 2008 new
 
-            Dim bili_out8 As Integer
+            Dim r_out8 As Integer
             Dim g_out8 As Integer
             Dim b_out8 As Integer
 
-            bili_out8 = TextBox10.BackColor.R
+            r_out8 = TextBox10.BackColor.R
             g_out8 = TextBox10.BackColor.G
             b_out8 = TextBox10.BackColor.B
             '---
-            Dim bili_out9 As Integer
+            Dim r_out9 As Integer
             Dim g_out9 As Integer
             Dim b_out9 As Integer
 
-            bili_out9 = TextBox11.BackColor.R
+            r_out9 = TextBox11.BackColor.R
             g_out9 = TextBox11.BackColor.G
             b_out9 = TextBox11.BackColor.B
             '---
-            Dim bili_out10 As Integer
+            Dim r_out10 As Integer
             Dim g_out10 As Integer
             Dim b_out10 As Integer
 
-            bili_out10 = TextBox12.BackColor.R
+            r_out10 = TextBox12.BackColor.R
             g_out10 = TextBox12.BackColor.G
             b_out10 = TextBox12.BackColor.B
             '---
-            Dim bili_out11 As Integer
+            Dim r_out11 As Integer
             Dim g_out11 As Integer
             Dim b_out11 As Integer
 
-            bili_out11 = TextBox13.BackColor.R
+            r_out11 = TextBox13.BackColor.R
             g_out11 = TextBox13.BackColor.G
             b_out11 = TextBox13.BackColor.B
             '---
-            Dim bili_out12 As Integer
+            Dim r_out12 As Integer
             Dim g_out12 As Integer
             Dim b_out12 As Integer
 
-            bili_out12 = TextBox14.BackColor.R
+            r_out12 = TextBox14.BackColor.R
             g_out12 = TextBox14.BackColor.G
             b_out12 = TextBox14.BackColor.B
             '---
-            Dim bili_out13 As Integer
+            Dim r_out13 As Integer
             Dim g_out13 As Integer
             Dim b_out13 As Integer
 
-            bili_out13 = TextBox15.BackColor.R
+            r_out13 = TextBox15.BackColor.R
             g_out13 = TextBox15.BackColor.G
             b_out13 = TextBox15.BackColor.B
             '---
-            Dim bili_out14 As Integer
+            Dim r_out14 As Integer
             Dim g_out14 As Integer
             Dim b_out14 As Integer
 
-            bili_out14 = TextBox16.BackColor.R
+            r_out14 = TextBox16.BackColor.R
             g_out14 = TextBox16.BackColor.G
             b_out14 = TextBox16.BackColor.B
 
@@ -818,9 +817,9 @@ Partial Public Class Form2
             'for 2008
 
 
-            Dim fmnomal_out As String
+            Dim fmnormal_out As String
 
-            fmnomal_out = "<colour name=""normal attribute"" red=""" + fmr_out + """" + " green=""" + fmg_out + """" + " blue=""" + fmb_out + """"
+            fmnormal_out = "<colour name=""normal attribute"" red=""" + fmr_out + """" + " green=""" + fmg_out + """" + " blue=""" + fmb_out + """"
 
             Dim fmgood_out As String
 
@@ -832,9 +831,9 @@ Partial Public Class Form2
             fmexcellent_out = "<colour name=""excellent attribute"" red=""" + fmr_out2 + """" + " green=""" + fmg_out2 + """" + " blue=""" + fmb_out2 + """"
 
 
-            Dim fmspecia_out As String
+            Dim fmspecial_out As String
 
-            fmspecia_out = "<colour name=""special attribute"" red=""" + fmr_out3 + """" + " green=""" + fmg_out3 + """" + " blue=""" + fmb_out3 + """"
+            fmspecial_out = "<colour name=""special attribute"" red=""" + fmr_out3 + """" + " green=""" + fmg_out3 + """" + " blue=""" + fmb_out3 + """"
 
 
             Dim fmattributelabel_out As String
@@ -842,9 +841,9 @@ Partial Public Class Form2
             fmattributelabel_out = "<colour name=""attribute label"" red=""" + fmr_out4 + """" + " green=""" + fmg_out4 + """" + " blue=""" + fmb_out4 + """"
 
 
-            Dim fmspecialattibutelabel_out As String
+            Dim fmspecialattributelabel_out As String
 
-            fmspecialattibutelabel_out = "<colour name=""special attribute label"" red=""" + fmr_out5 + """" + " green=""" + fmg_out5 + """" + " blue=""" + fmb_out5 + """"
+            fmspecialattributelabel_out = "<colour name=""special attribute label"" red=""" + fmr_out5 + """" + " green=""" + fmg_out5 + """" + " blue=""" + fmb_out5 + """"
 
 
             Dim fmprofileextratext_out As String
@@ -906,7 +905,7 @@ Partial Public Class Form2
 
             Dim fmattributelabel_out1 As String
 
-            Dim fmspecailattributelabel_out1 As String
+            Dim fmspecialattributelabel_out1 As String
 
             Dim fmprofileextratext_out1 As String
 
@@ -930,107 +929,107 @@ Partial Public Class Form2
             ' The new entries use the same prefix form as the old ones, so each replacement swaps
             ' only the colour values and keeps whatever followed blue in the file.
             ' Integer.ToString gives plain decimal with no padding, so 7 is written as "7".
-            fmlow_out1 = "<colour name=""low attribute"" red=""" + bili.ToString + """" + " green=""" + g.ToString + """" + " blue=""" + b.ToString + """"
+            fmlow_out1 = "<colour name=""low attribute"" red=""" + r.ToString + """" + " green=""" + g.ToString + """" + " blue=""" + b.ToString + """"
 
 
-            fmnormal_out1 = "<colour name=""normal attribute"" red=""" + bili_out.ToString + """" + " green=""" + g_out.ToString + """" + " blue=""" + b_out.ToString + """"
+            fmnormal_out1 = "<colour name=""normal attribute"" red=""" + r_out.ToString + """" + " green=""" + g_out.ToString + """" + " blue=""" + b_out.ToString + """"
 
-            fmgood_out1 = "<colour name=""good attribute"" red=""" + bili_out1.ToString + """" + " green=""" + g_out1.ToString + """" + " blue=""" + b_out1.ToString + """"
-            fmexcellent_out1 = "<colour name=""excellent attribute"" red=""" + bili_out2.ToString + """" + " green=""" + g_out2.ToString + """" + " blue=""" + b_out2.ToString + """"
-            fmspecial_out1 = "<colour name=""special attribute"" red=""" + bili_out3.ToString + """" + " green=""" + g_out3.ToString + """" + " blue=""" + b_out3.ToString + """"
+            fmgood_out1 = "<colour name=""good attribute"" red=""" + r_out1.ToString + """" + " green=""" + g_out1.ToString + """" + " blue=""" + b_out1.ToString + """"
+            fmexcellent_out1 = "<colour name=""excellent attribute"" red=""" + r_out2.ToString + """" + " green=""" + g_out2.ToString + """" + " blue=""" + b_out2.ToString + """"
+            fmspecial_out1 = "<colour name=""special attribute"" red=""" + r_out3.ToString + """" + " green=""" + g_out3.ToString + """" + " blue=""" + b_out3.ToString + """"
 
             '----------
             '2008
 
-            fmattributelabel_out1 = "<colour name=""attribute label"" red=""" + bili_out4.ToString + """" + " green=""" + g_out4.ToString + """" + " blue=""" + b_out4.ToString + """"
-            fmspecailattributelabel_out1 = "<colour name=""special attribute label"" red=""" + bili_out5.ToString + """" + " green=""" + g_out5.ToString + """" + " blue=""" + b_out5.ToString + """"
-            fmprofileextratext_out1 = "<colour name=""profile extra text"" red=""" + bili_out6.ToString + """" + " green=""" + g_out6.ToString + """" + " blue=""" + b_out6.ToString + """"
-            fmvirtualplayer_out1 = "<colour name=""virtual player"" red=""" + bili_out7.ToString + """" + " green=""" + g_out7.ToString + """" + " blue=""" + b_out7.ToString + """"
+            fmattributelabel_out1 = "<colour name=""attribute label"" red=""" + r_out4.ToString + """" + " green=""" + g_out4.ToString + """" + " blue=""" + b_out4.ToString + """"
+            fmspecialattributelabel_out1 = "<colour name=""special attribute label"" red=""" + r_out5.ToString + """" + " green=""" + g_out5.ToString + """" + " blue=""" + b_out5.ToString + """"
+            fmprofileextratext_out1 = "<colour name=""profile extra text"" red=""" + r_out6.ToString + """" + " green=""" + g_out6.ToString + """" + " blue=""" + b_out6.ToString + """"
+            fmvirtualplayer_out1 = "<colour name=""virtual player"" red=""" + r_out7.ToString + """" + " green=""" + g_out7.ToString + """" + " blue=""" + b_out7.ToString + """"
 
-            fmloanout_out1 = "<colour name=""loan out"" red=""" + bili_out8.ToString + """" + " green=""" + g_out8.ToString + """" + " blue=""" + b_out8.ToString + """"
+            fmloanout_out1 = "<colour name=""loan out"" red=""" + r_out8.ToString + """" + " green=""" + g_out8.ToString + """" + " blue=""" + b_out8.ToString + """"
 
-            fmloanin_out1 = "<colour name=""loan in"" red=""" + bili_out9.ToString + """" + " green=""" + g_out9.ToString + """" + " blue=""" + b_out9.ToString + """"
+            fmloanin_out1 = "<colour name=""loan in"" red=""" + r_out9.ToString + """" + " green=""" + g_out9.ToString + """" + " blue=""" + b_out9.ToString + """"
 
-            fmcoownin_out1 = "<colour name=""co own in"" red=""" + bili_out10.ToString + """" + " green=""" + g_out10.ToString + """" + " blue=""" + b_out10.ToString + """"
+            fmcoownin_out1 = "<colour name=""co own in"" red=""" + r_out10.ToString + """" + " green=""" + g_out10.ToString + """" + " blue=""" + b_out10.ToString + """"
 
-            fmcoownout_out1 = "<colour name=""co own out"" red=""" + bili_out11.ToString + """" + " green=""" + g_out11.ToString + """" + " blue=""" + b_out11.ToString + """"
+            fmcoownout_out1 = "<colour name=""co own out"" red=""" + r_out11.ToString + """" + " green=""" + g_out11.ToString + """" + " blue=""" + b_out11.ToString + """"
 
-            fmtrialin_out1 = "<colour name=""trial in"" red=""" + bili_out12.ToString + """" + " green=""" + g_out12.ToString + """" + " blue=""" + b_out12.ToString + """"
+            fmtrialin_out1 = "<colour name=""trial in"" red=""" + r_out12.ToString + """" + " green=""" + g_out12.ToString + """" + " blue=""" + b_out12.ToString + """"
 
-            fmtrialout_out1 = "<colour name=""trial out"" red=""" + bili_out13.ToString + """" + " green=""" + g_out13.ToString + """" + " blue=""" + b_out13.ToString + """"
+            fmtrialout_out1 = "<colour name=""trial out"" red=""" + r_out13.ToString + """" + " green=""" + g_out13.ToString + """" + " blue=""" + b_out13.ToString + """"
 
-            fmshortlisted_out1 = "<colour name=""shortlisted"" red=""" + bili_out14.ToString + """" + " green=""" + g_out14.ToString + """" + " blue=""" + b_out14.ToString + """"
+            fmshortlisted_out1 = "<colour name=""shortlisted"" red=""" + r_out14.ToString + """" + " green=""" + g_out14.ToString + """" + " blue=""" + b_out14.ToString + """"
 
-            Dim fmxytext As String
+            Dim fmtext_normal As String
 
             ' Replacement runs on fmcolortext, the text exactly as read, not on the stripped copy
             ' used for parsing, so quotes, brackets and line breaks survive. Replace here compares
             ' case-sensitively and replaces every occurrence. If the rebuilt old entry is not
             ' found, the text comes back unchanged and no error is raised.
-            fmxytext = Replace(fmcolortext, fmnomal_out, fmnormal_out1)
+            fmtext_normal = Replace(fmcolortext, fmnormal_out, fmnormal_out1)
 
-            Dim fmxytextxy As String
+            Dim fmtext_good As String
 
-            fmxytextxy = Replace(fmxytext, fmgood_out, fmgood_out1)
+            fmtext_good = Replace(fmtext_normal, fmgood_out, fmgood_out1)
 
-            Dim fmxytextxy1 As String
+            Dim fmtext_excellent As String
 
-            fmxytextxy1 = Replace(fmxytextxy, fmexcellent_out, fmexcellent_out1)
+            fmtext_excellent = Replace(fmtext_good, fmexcellent_out, fmexcellent_out1)
 
             '-----------------------------
 
-            Dim fmxytextxy7 As String
+            Dim fmtext_low As String
             ' The order of these replacements does not matter. Each search string includes its own
             ' quoted name, and name="attribute label" cannot match inside name="special attribute
             ' label" because the opening quote comes right before the name.
-            fmxytextxy7 = Replace(fmxytextxy1, fmlow_out, fmlow_out1)
+            fmtext_low = Replace(fmtext_excellent, fmlow_out, fmlow_out1)
 
-            Dim fmxytextxy2 As String
-            fmxytextxy2 = Replace(fmxytextxy7, fmspecia_out, fmspecial_out1)
+            Dim fmtext_special As String
+            fmtext_special = Replace(fmtext_low, fmspecial_out, fmspecial_out1)
 
-            Dim fmxytextxy3 As String
-            fmxytextxy3 = Replace(fmxytextxy2, fmattributelabel_out, fmattributelabel_out1)
+            Dim fmtext_attributelabel As String
+            fmtext_attributelabel = Replace(fmtext_special, fmattributelabel_out, fmattributelabel_out1)
 
-            Dim fmxytextxy4 As String
-            fmxytextxy4 = Replace(fmxytextxy3, fmspecialattibutelabel_out, fmspecailattributelabel_out1)
-
-
-            Dim fmxytextxy5 As String
-            fmxytextxy5 = Replace(fmxytextxy4, fmprofileextratext_out, fmprofileextratext_out1)
-
-            Dim fmxytextxy6 As String
-            fmxytextxy6 = Replace(fmxytextxy5, fmvirtualplayer_out, fmvirtualplayer_out1)
-
-            Dim fmxytextxy8 As String
-            fmxytextxy8 = Replace(fmxytextxy6, fmloanout_out, fmloanout_out1)
-
-            Dim fmxytextxy9 As String
-            fmxytextxy9 = Replace(fmxytextxy8, fmloanin_out, fmloanin_out1)
-
-            '-----------------------------
-            Dim fmxytextxy10 As String
-            fmxytextxy10 = Replace(fmxytextxy9, fmcoownin_out, fmcoownin_out1)
+            Dim fmtext_specialattributelabel As String
+            fmtext_specialattributelabel = Replace(fmtext_attributelabel, fmspecialattributelabel_out, fmspecialattributelabel_out1)
 
 
-            Dim fmxytextxy11 As String
-            fmxytextxy11 = Replace(fmxytextxy10, fmcoownout_out, fmcoownout_out1)
+            Dim fmtext_profileextratext As String
+            fmtext_profileextratext = Replace(fmtext_specialattributelabel, fmprofileextratext_out, fmprofileextratext_out1)
+
+            Dim fmtext_virtualplayer As String
+            fmtext_virtualplayer = Replace(fmtext_profileextratext, fmvirtualplayer_out, fmvirtualplayer_out1)
+
+            Dim fmtext_loanout As String
+            fmtext_loanout = Replace(fmtext_virtualplayer, fmloanout_out, fmloanout_out1)
+
+            Dim fmtext_loanin As String
+            fmtext_loanin = Replace(fmtext_loanout, fmloanin_out, fmloanin_out1)
 
             '-----------------------------
-            Dim fmxytextxy12 As String
-            fmxytextxy12 = Replace(fmxytextxy11, fmtrialin_out, fmtrialin_out1)
-
-            Dim fmxytextxy13 As String
-            fmxytextxy13 = Replace(fmxytextxy12, fmtrialout_out, fmtrialout_out1)
+            Dim fmtext_coownin As String
+            fmtext_coownin = Replace(fmtext_loanin, fmcoownin_out, fmcoownin_out1)
 
 
-            Dim fmxytextxy14 As String
+            Dim fmtext_coownout As String
+            fmtext_coownout = Replace(fmtext_coownin, fmcoownout_out, fmcoownout_out1)
+
+            '-----------------------------
+            Dim fmtext_trialin As String
+            fmtext_trialin = Replace(fmtext_coownout, fmtrialin_out, fmtrialin_out1)
+
+            Dim fmtext_trialout As String
+            fmtext_trialout = Replace(fmtext_trialin, fmtrialout_out, fmtrialout_out1)
+
+
+            Dim fmtext_shortlisted As String
             ' This last result is written back whole, replacing the file rather than appending to
             ' it.
-            fmxytextxy14 = Replace(fmxytextxy13, fmshortlisted_out, fmshortlisted_out1)
+            fmtext_shortlisted = Replace(fmtext_trialout, fmshortlisted_out, fmshortlisted_out1)
 
 
             'final
-            My.Computer.FileSystem.WriteAllText(fmcolorsfilexy, fmxytextxy14, False, System.Text.Encoding.Default)
+            My.Computer.FileSystem.WriteAllText(fmcolorsfile, fmtext_shortlisted, False, System.Text.Encoding.Default)
 
 
             ' Shown whenever the write finished, including when some entries were not matched and
